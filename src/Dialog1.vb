@@ -3,6 +3,11 @@ Friend Class Dialog1
         Call EndApp()
     End Sub
 
+    Private Sub Dialog1_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.VisibleChanged
+        ' Mono's ShowDialog disables every open form, this one too once it has been shown.
+        If Me.Visible And Me.Modal Then Me.Enabled = True
+    End Sub
+
     Private Sub Form_Initialize_Renamed()
         InitCommonControls()
     End Sub
@@ -24,9 +29,9 @@ Friend Class Dialog1
                 Call Main1(i)
             Else
 
-                ' Unticked rows close their instance, so row i and iAppEs.Item(i) must name the
+                ' Unticked rows close their instance, so row i and iAppEs(i) must name the
                 ' same version.
-                iAppEs.Item(i).Quit()
+                iAppEs(i).Quit()
 
             End If
         Next
