@@ -1,0 +1,107 @@
+/* Stand-in for Windows' advapi32.dll: the registry calls that MenuSetup makes, kept in files.
+   A key is a folder under REGISTRY_DIR (else $HOME/.registry), a predefined root key by its name,
+   the subkey's backslashes as folders; a value is a file named after it holding the bytes given. */
+#include <errno.h>
+#include <limits.h>
+#include <stdio.h>
+#include <stdlib.h>
+#include <string.h>
+#include <sys/stat.h>
+
+#define ERROR_FILE_NOT_FOUND 2
+#define ERROR_ACCESS_DENIED 5
+#define ERROR_INVALID_HANDLE 6
+#define ERROR_NOT_ENOUGH_MEMORY 8
+
+static char *keys[64]; /* handle n is the key folder keys[n - 1] */
+
+static const char *root_name(unsigned int hkey)
+{
+    switch (hkey) {
+    case 0x80000000u: return "HKEY_CLASSES_ROOT";
+    case 0x80000001u: return "HKEY_CURRENT_USER";
+    case 0x80000002u: return "HKEY_LOCAL_MACHINE";
+    case 0x80000003u: return "HKEY_USERS";
+    case 0x80000005u: return "HKEY_CURRENT_CONFIG";
+    case 0x80000006u: return "HKEY_DYN_DATA";
+    }
+    return NULL;
+}
+
+/* Writes the folder of an open or predefined key into path; 0, or the Windows error. */
+static int key_folder(int hkey, char *path)
+{
+    const char *root = root_name((unsigned int)hkey);
+    if (root) {
+        const char *dir = getenv("REGISTRY_DIR");
+        if (dir)
+            snprintf(path, PATH_MAX, "%s/%s", dir, root);
+        else
+            snprintf(path, PATH_MAX, "%s/.registry/%s", getenv("HOME"), root);
+        return 0;
+    }
+    if (hkey < 1 || hkey > 64 || !keys[hkey - 1])
+        return ERROR_INVALID_HANDLE;
+    snprintf(path, PATH_MAX, "%s", keys[hkey - 1]);
+    return 0;
+}
+
+int RegCreateKeyA(int hkey, const char *subkey, int *result)
+{
+    char path[PATH_MAX];
+    size_t len;
+    int handle, error = key_folder(hkey, path);
+    if (error)
+        return error;
+    len = strlen(path);
+    if (subkey && *subkey)
+        snprintf(path + len, PATH_MAX - len, "/%s", subkey);
+    for (char *c = path + 1; ; c++) {
+        if (*c == '\\')
+            *c = '/';
+        if (*c == '/' || *c == '\0') {
+            char end = *c;
+            *c = '\0';
+            if (mkdir(path, 0755) != 0 && errno != EEXIST)
+                return ERROR_ACCESS_DENIED;
+            *c = end;
+            if (end == '\0')
+                break;
+        }
+    }
+    for (handle = 1; handle <= 64 && keys[handle - 1]; handle++)
+        ;
+    if (handle > 64 || !(keys[handle - 1] = strdup(path)))
+        return ERROR_NOT_ENOUGH_MEMORY;
+    *result = handle;
+    return 0;
+}
+
+int RegSetValueExA(int hkey, const char *name, int reserved, int type, const char *data, int size)
+{
+    char path[PATH_MAX];
+    size_t len;
+    FILE *value;
+    int error = key_folder(hkey, path);
+    if (error)
+        return error;
+    len = strlen(path);
+    snprintf(path + len, PATH_MAX - len, "/%s", name);
+    if (!(value = fopen(path, "wb")))
+        return errno == ENOENT ? ERROR_FILE_NOT_FOUND : ERROR_ACCESS_DENIED;
+    error = fwrite(data, 1, size, value) == (size_t)size ? 0 : ERROR_ACCESS_DENIED;
+    if (fclose(value) != 0)
+        error = ERROR_ACCESS_DENIED;
+    return error;
+}
+
+int RegCloseKey(int hkey)
+{
+    if (root_name((unsigned int)hkey))
+        return 0;
+    if (hkey < 1 || hkey > 64 || !keys[hkey - 1])
+        return ERROR_INVALID_HANDLE;
+    free(keys[hkey - 1]);
+    keys[hkey - 1] = NULL;
+    return 0;
+}
