@@ -72,7 +72,7 @@ Module Module1
         ElseIf nInst > 1 Then
             MsgBox(NbInst & LoadResourceString(211) & nInst & vbCrLf & LoadResourceString(215) & LoadResourceString(216), vbExclamation, LoadResourceString(203) & App & " " & AppDir)
         End If
-        End
+        Exit Sub
 
         'Fin du programme :
 ENDapp:
