@@ -23,7 +23,7 @@ Public Class StartTests
 
     <Fact>
     Public Sub AppYearNamesListedVersionsByYearAndOthersByTheirFirstFiveCharacters()
-        Environment.SetEnvironmentVariable("ACAD_VERSIONS", "15.06s;16.2s (LMS Tech)")
+        Environment.SetEnvironmentVariable("ACAD_VERSIONS", "15.06s (LMS Tech)")
         Assert.Equal("2002", AppYear(CreateObject("AutoCAD.Application.15")))
         Environment.SetEnvironmentVariable("ACAD_VERSIONS", "23.1s (LMS Tech)")
         Assert.Equal("23-1s", AppYear(CreateObject("AutoCAD.Application.23")))
