@@ -36,8 +36,11 @@ Class RegistryAccess
     Private Declare Function RegCreateKey Lib "advapi32.dll" Alias "RegCreateKeyA" (ByVal hKey As Integer, ByVal lpSubKey As String, ByRef phkResult As Integer) As Integer
     Private Declare Function RegDeleteValue Lib "advapi32.dll" Alias "RegDeleteValueA" (ByVal hKey As Integer, ByVal lpValueName As String) As Integer
     Private Declare Function RegDeleteKey Lib "advapi32.dll" Alias "RegDeleteKeyA" (ByVal hKey As Integer, ByVal lpSubKey As String) As Integer
-    Private Declare Function RegQueryValueEx Lib "advapi32.dll" Alias "RegQueryValueExA" (ByVal hKey As Integer, ByVal lpValueName As String, ByVal lpReserved As Integer, ByRef lpType As Integer, ByRef lpData As Object, ByRef lpcbData As Integer) As Integer
+    Private Declare Function RegQueryValueEx Lib "advapi32.dll" Alias "RegQueryValueExA" (ByVal hKey As Integer, ByVal lpValueName As String, ByVal lpReserved As Integer, ByRef lpType As Integer, ByVal lpData As String, ByRef lpcbData As Integer) As Integer
+    Private Declare Function RegQueryValueExLong Lib "advapi32.dll" Alias "RegQueryValueExA" (ByVal hKey As Integer, ByVal lpValueName As String, ByVal lpReserved As Integer, ByRef lpType As Integer, ByRef lpData As Integer, ByRef lpcbData As Integer) As Integer
+    Private Declare Function RegQueryValueExNULL Lib "advapi32.dll" Alias "RegQueryValueExA" (ByVal hKey As Integer, ByVal lpValueName As String, ByVal lpReserved As Integer, ByRef lpType As Integer, ByVal lpData As Integer, ByRef lpcbData As Integer) As Integer
     Private Declare Function RegSetValueEx Lib "advapi32.dll" Alias "RegSetValueExA" (ByVal hKey As Integer, ByVal lpValueName As String, ByVal Reserved As Integer, ByVal dwType As Integer, ByVal lpData As String, ByVal cbData As Integer) As Integer
+    Private Declare Function RegSetValueExLong Lib "advapi32.dll" Alias "RegSetValueExA" (ByVal hKey As Integer, ByVal lpValueName As String, ByVal Reserved As Integer, ByVal dwType As Integer, ByRef lpData As Integer, ByVal cbData As Integer) As Integer
     '--------------------------------------------------------------------
     ' Name:     RegQueryStringValue 
     ' Inputs:   ByVal hKey As Integer - Key to be queried against 
@@ -48,17 +51,17 @@ Class RegistryAccess
     Private Function RegQueryStringValue(ByVal hKey As Integer, ByVal strValueName As String) As String
         Dim lResult, lValueType, lBuffer As Integer
         Dim strBuffer As String
-        Dim intZeroPos As Short
+        Dim intZeroPos As Integer
         ' With no buffer given, this call only fills lValueType with the stored type and lBuffer
         ' with the data size in bytes; nothing is read unless it returns 0.
-        lResult = RegQueryValueEx(hKey, strValueName, 0&, lValueType, 0, lBuffer)
+        lResult = RegQueryValueExNULL(hKey, strValueName, 0&, lValueType, 0, lBuffer)
         If lResult = 0 Then
             ' Only REG_SZ and REG_BINARY are read; any other type or failed query leaves the
             ' result as Nothing.
             If lValueType = REG_SZ Then
 
-                'Create a string buffer 
-                strBuffer = New String(Chr(0), lBuffer)
+                'Create a string buffer, one longer so that a null follows data stored without one 
+                strBuffer = New String(Chr(0), lBuffer + 1)
                 'Retrieve the key's content 
                 lResult = RegQueryValueEx(hKey, strValueName, 0&, 0, strBuffer, lBuffer)
                 If lResult = 0 Then
@@ -66,7 +69,7 @@ Class RegistryAccess
                     RegQueryStringValue = Left(strBuffer, InStr(1, strBuffer, Chr(0)) - 1)
                 End If
             ElseIf lValueType = REG_BINARY Then
-                lResult = RegQueryValueEx(hKey, strValueName, 0&, 0, intZeroPos, lBuffer)
+                lResult = RegQueryValueExLong(hKey, strValueName, 0&, 0, intZeroPos, lBuffer)
                 If lResult = 0 Then
                     RegQueryStringValue = CStr(intZeroPos)
                 End If
@@ -82,10 +85,13 @@ Class RegistryAccess
         Dim lResult As Object
         'Open the key 
         RegOpenKey(CType(hKey, Integer), strPath, lResult)
-        'Get the key's content 
-        lRetValue = RegQueryStringValue(lResult, strValueName)
-        'Close the key 
-        RegCloseKey(lResult)
+        Try
+            'Get the key's content 
+            lRetValue = RegQueryStringValue(lResult, strValueName)
+        Finally
+            'Close the key 
+            RegCloseKey(lResult)
+        End Try
         kGetString = lRetValue
     End Function
     ''' <summary>
@@ -94,16 +100,16 @@ Class RegistryAccess
     Public Sub kSaveString(ByRef hKey As hKeyVal, ByRef strPath As String, ByRef strValueName As String, ByRef strData As String)
         Dim lResult As Object
         RegCreateKey(CType(hKey, Integer), strPath, lResult)
-        ' The size is the character count, so "abc" gives cbData 3.
-        RegSetValueEx(lResult, strValueName, 0&, REG_SZ, strData, Len(strData)) 'String value 
+        ' The size counts the terminating null, so "abc" gives cbData 4.
+        RegSetValueEx(lResult, strValueName, 0&, REG_SZ, strData, Len(strData) + 1) 'String value 
         RegCloseKey(lResult)
     End Sub
     Public Sub kSaveStringLong(ByRef hKey As hKeyVal, ByRef strPath As String, ByRef strValueName As String, ByRef strData As String)
         Dim lResult As Object
         RegCreateKey(CType(hKey, Integer), strPath, lResult)
-        ' The value is stored as REG_BINARY with a fixed size of 4; CByte throws when strData is
-        ' not a number from 0 to 255.
-        RegSetValueEx(lResult, strValueName, 0&, REG_BINARY, CByte(strData), 4)
+        ' The value is stored as REG_BINARY, the 4 bytes of an Integer; CInt throws when strData is
+        ' not a number in its range.
+        RegSetValueExLong(lResult, strValueName, 0&, REG_BINARY, CInt(strData), 4)
         RegCloseKey(lResult)
     End Sub
     ''' <summary>

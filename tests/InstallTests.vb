@@ -40,10 +40,15 @@ Public Class InstallTests
     End Sub
 
     <Fact>
-    Public Sub KSaveStringWritesTheTextUnderRegistryDir()
+    Public Sub RegistryAccessSavesTextAndNumbersUnderRegistryDirAndReadsThemBack()
+        Dim Registry As New RegistryAccess()
         Environment.SetEnvironmentVariable("REGISTRY_DIR", Folder)
-        Call New RegistryAccess().kSaveString(RegistryAccess.hKeyVal.HKEY_LOCAL_MACHINE, "SOFTWARE\EvvoNex\Essai\Menu", "Path", "/opt/menus")
-        Assert.Equal("/opt/menus", IO.File.ReadAllText(IO.Path.Combine(Folder, "HKEY_LOCAL_MACHINE/SOFTWARE/EvvoNex/Essai/Menu/Path")))
+        Registry.kSaveString(RegistryAccess.hKeyVal.HKEY_LOCAL_MACHINE, "SOFTWARE\EvvoNex\Essai\Menu", "Path", "/opt/menus")
+        Assert.Equal("1" & vbLf & "/opt/menus" & Chr(0), IO.File.ReadAllText(IO.Path.Combine(Folder, "HKEY_LOCAL_MACHINE/SOFTWARE/EvvoNex/Essai/Menu/Path")))
+        Assert.Equal("/opt/menus", Registry.kGetString(RegistryAccess.hKeyVal.HKEY_LOCAL_MACHINE, "SOFTWARE\EvvoNex\Essai\Menu", "Path"))
+
+        Registry.kSaveStringLong(RegistryAccess.hKeyVal.HKEY_LOCAL_MACHINE, "SOFTWARE\EvvoNex\Essai\Menu", "Count", "300")
+        Assert.Equal("300", Registry.kGetString(RegistryAccess.hKeyVal.HKEY_LOCAL_MACHINE, "SOFTWARE\EvvoNex\Essai\Menu", "Count"))
     End Sub
 
 End Class
