@@ -74,10 +74,10 @@ Module Module1
         End If
         Exit Sub
 
-        'Fin du programme :
+        'Fin pour cette version d'AutoCAD :
 ENDapp:
         AppEs.Quit()
-        End
+        FileClose(FileNo)
     End Sub
 
     'Lire une ressource string :
