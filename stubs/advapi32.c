@@ -144,13 +144,14 @@ int RegQueryValueExA(int hkey, const char *name, int *reserved, int *type, char 
         || fseek(value, 0, SEEK_END) != 0 || (end = ftell(value)) < 0 || fseek(value, start, SEEK_SET) != 0)
         error = ERROR_ACCESS_DENIED;
     else {
+        long length = end - start;
         if (type)
             *type = stored;
-        if (data && *size >= end - start && fread(data, 1, end - start, value) != (size_t)(end - start))
-            error = ERROR_ACCESS_DENIED;
-        else if (data && *size < end - start)
+        if (data && *size < length)
             error = ERROR_MORE_DATA;
-        *size = end - start;
+        else if (data && fread(data, 1, length, value) != (size_t)length)
+            error = ERROR_ACCESS_DENIED;
+        *size = length;
     }
     fclose(value);
     return error;
