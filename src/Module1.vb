@@ -31,7 +31,7 @@ Module Module1
         'Selection du menu (AppDir) :
         Filter1 = Replace(Command(), Chr(34), "")
 
-        AppEs = iAppEs(CInt(Ind))
+        AppEs = iAppEs(Ind)
         If AppEs Is Nothing Then
             MsgMess = LoadResourceString(200) & vbCrLf & LoadResourceString(201) & vbCrLf & LoadResourceString(202)
             MsgBox(MsgMess, vbExclamation, LoadResourceString(203) & App & " " & AppDir)

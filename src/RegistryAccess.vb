@@ -84,7 +84,7 @@ Class RegistryAccess
         Dim lRetValue As Object
         Dim lResult As Object
         'Open the key 
-        RegOpenKey(CType(hKey, Integer), strPath, lResult)
+        RegOpenKey(hKey, strPath, lResult)
         Try
             'Get the key's content 
             lRetValue = RegQueryStringValue(lResult, strValueName)
@@ -99,14 +99,14 @@ Class RegistryAccess
     ''' </summary>
     Public Sub kSaveString(ByRef hKey As hKeyVal, ByRef strPath As String, ByRef strValueName As String, ByRef strData As String)
         Dim lResult As Object
-        RegCreateKey(CType(hKey, Integer), strPath, lResult)
+        RegCreateKey(hKey, strPath, lResult)
         ' The size counts the terminating null, so "abc" gives cbData 4.
         RegSetValueEx(lResult, strValueName, 0&, REG_SZ, strData, Len(strData) + 1) 'String value 
         RegCloseKey(lResult)
     End Sub
     Public Sub kSaveStringLong(ByRef hKey As hKeyVal, ByRef strPath As String, ByRef strValueName As String, ByRef strData As String)
         Dim lResult As Object
-        RegCreateKey(CType(hKey, Integer), strPath, lResult)
+        RegCreateKey(hKey, strPath, lResult)
         ' The value is stored as REG_BINARY, the 4 bytes of an Integer; CInt throws when strData is
         ' not a number in its range.
         RegSetValueExLong(lResult, strValueName, 0&, REG_BINARY, CInt(strData), 4)
@@ -118,14 +118,14 @@ Class RegistryAccess
     ''' </summary>
     Public Sub kDelSetting(ByRef hKey As hKeyVal, ByRef strPath As String, ByRef strValueName As String)
         Dim lResult As Object
-        RegCreateKey(CType(hKey, Integer), strPath, lResult)
+        RegCreateKey(hKey, strPath, lResult)
         RegDeleteValue(lResult, strValueName)
         RegCloseKey(lResult)
     End Sub
     Public Sub kDelete(ByRef hKey As hKeyVal, ByRef strPath As String, ByRef strSubKey As String)
         Dim lResult As Integer, lHandle As Integer
         ' The parent is opened rather than created, so nothing is created when strPath is absent.
-        RegOpenKey(CType(hKey, Integer), strPath, lHandle)
+        RegOpenKey(hKey, strPath, lHandle)
         lResult = RegDeleteKey(lHandle, strSubKey)
         RegCloseKey(lHandle)
     End Sub
