@@ -51,7 +51,7 @@ Class RegistryAccess
     Private Function RegQueryStringValue(ByVal hKey As Integer, ByVal strValueName As String) As String
         Dim lResult, lValueType, lBuffer As Integer
         Dim strBuffer As String
-        Dim intZeroPos As Integer
+        Dim intData As Integer
         ' With no buffer given, this call only fills lValueType with the stored type and lBuffer
         ' with the data size in bytes; nothing is read unless it returns 0.
         lResult = RegQueryValueExNULL(hKey, strValueName, 0&, lValueType, 0, lBuffer)
@@ -69,9 +69,9 @@ Class RegistryAccess
                     RegQueryStringValue = Left(strBuffer, InStr(1, strBuffer, Chr(0)) - 1)
                 End If
             ElseIf lValueType = REG_BINARY Then
-                lResult = RegQueryValueExLong(hKey, strValueName, 0&, 0, intZeroPos, lBuffer)
+                lResult = RegQueryValueExLong(hKey, strValueName, 0&, 0, intData, lBuffer)
                 If lResult = 0 Then
-                    RegQueryStringValue = CStr(intZeroPos)
+                    RegQueryStringValue = CStr(intData)
                 End If
             End If
         End If
