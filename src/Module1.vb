@@ -46,8 +46,8 @@ Module Module1
         Do Until EOF(FileNo)
             Input(FileNo, App)
             Input(FileNo, AppDir)
-            Input(FileNo, MnFile)
             Input(FileNo, MnName)
+            Input(FileNo, MnFile)
             Input(FileNo, sInst)
             Input(FileNo, PopMn)
             MsgMess = LoadResourceString(204) & AcVer & LoadResourceString(205) & vbCrLf & LoadResourceString(217) & App & " " & AppDir & LoadResourceString(206) & vbCrLf & LoadResourceString(207) & "EvvoNex MenuSetup" & Chr(169) & " R" & My.Application.Info.Version.Major & "." & My.Application.Info.Version.Minor & LoadResourceString(208)
@@ -55,7 +55,7 @@ Module Module1
             ' No quits AutoCAD and skips the remaining records and the summary.
             If Rep = vbNo Then GoTo ENDapp
             If sInst Then AppPath.kSaveString(RegistryAccess.hKeyVal.HKEY_LOCAL_MACHINE, "SOFTWARE\EvvoNex\" & App & "\" & AppDir, "Path", My.Application.Info.DirectoryPath)
-            InstOK = MnInstall(MnFile, My.Application.Info.DirectoryPath, MnName, PopMn)
+            InstOK = MnInstall(MnName, My.Application.Info.DirectoryPath, MnFile, PopMn)
             If InstOK Then
                 MsgBox(LoadResourceString(209) & vbCrLf & LoadResourceString(210) & App & " " & AppDir & ".", vbInformation, LoadResourceString(203) & App & " " & AppDir)
             Else
