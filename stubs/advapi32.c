@@ -15,7 +15,14 @@
 #define ERROR_NOT_ENOUGH_MEMORY 8
 #define ERROR_MORE_DATA 234
 
-static char *keys[64]; /* handle n is the key folder keys[n - 1] */
+#define KEY_HANDLES 64
+
+static char *keys[KEY_HANDLES]; /* handle n is the key folder keys[n - 1] */
+
+static int is_open(int hkey)
+{
+    return hkey >= 1 && hkey <= KEY_HANDLES && keys[hkey - 1];
+}
 
 static const char *root_name(unsigned int hkey)
 {
@@ -42,7 +49,7 @@ static int key_folder(int hkey, char *path)
             snprintf(path, PATH_MAX, "%s/.registry/%s", getenv("HOME"), root);
         return 0;
     }
-    if (hkey < 1 || hkey > 64 || !keys[hkey - 1])
+    if (!is_open(hkey))
         return ERROR_INVALID_HANDLE;
     snprintf(path, PATH_MAX, "%s", keys[hkey - 1]);
     return 0;
@@ -78,9 +85,9 @@ static int subkey_folder(int hkey, const char *subkey, int create, char *path)
 static int open_handle(const char *path, int *result)
 {
     int handle;
-    for (handle = 1; handle <= 64 && keys[handle - 1]; handle++)
+    for (handle = 1; handle <= KEY_HANDLES && keys[handle - 1]; handle++)
         ;
-    if (handle > 64 || !(keys[handle - 1] = strdup(path)))
+    if (handle > KEY_HANDLES || !(keys[handle - 1] = strdup(path)))
         return ERROR_NOT_ENOUGH_MEMORY;
     *result = handle;
     return 0;
@@ -161,7 +168,7 @@ int RegCloseKey(int hkey)
 {
     if (root_name((unsigned int)hkey))
         return 0;
-    if (hkey < 1 || hkey > 64 || !keys[hkey - 1])
+    if (!is_open(hkey))
         return ERROR_INVALID_HANDLE;
     free(keys[hkey - 1]);
     keys[hkey - 1] = NULL;
